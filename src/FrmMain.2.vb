@@ -17,7 +17,7 @@ Partial Public Class FrmMain
     Friend WithEvents ComboBox1 As System.Windows.Forms.ComboBox
 
     ' スクエア位置
-    Dim gintPosition() As Integer
+    Dim gintPosition(4) As Integer
     Dim gintSquareNo As Integer
 
     '***********************************************

@@ -21,6 +21,27 @@ Partial Public Class FrmMain
             g.Dispose()
         End With
     End Sub 'PictureBox1初期表示
+
+    ''' <summary>
+    ''' Draws the gold crop box from (x1, y1) to (x2, y2) with the 16 x 16 handles that
+    ''' MarkSelectSquare hit-tests: four corners, four edge midpoints and the centre.
+    ''' </summary>
+    Public Sub DrawIniArea4Pos(ByVal pintX1 As Integer, ByVal pintY1 As Integer, ByVal pintX2 As Integer, ByVal pintY2 As Integer)
+        ''--  Picture1に金の四角を作成
+        Dim pencil1 As New Pen(Color.Gold, 2)
+        Dim pencil3 As New Pen(Color.Magenta, 2)
+        Dim g As Graphics = PictureBox1.CreateGraphics
+
+        ''--  枠の作成
+        g.DrawRectangle(pencil1, pintX1, pintY1, pintX2 - pintX1, pintY2 - pintY1)
+        ''--  四隅・辺の中点・中心のスクエア作成
+        For Each pintX As Integer In {pintX1, CInt((pintX1 + pintX2) / 2), pintX2}
+            For Each pintY As Integer In {pintY1, CInt((pintY1 + pintY2) / 2), pintY2}
+                g.DrawRectangle(pencil3, pintX - 8, pintY - 8, 16, 16)
+            Next
+        Next
+        g.Dispose()
+    End Sub
 #End Region
 
 #Region "PictureBox1ドラッグオーバー"

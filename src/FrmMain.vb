@@ -42,13 +42,13 @@ Partial Public Class FrmMain
     Friend WithEvents TextBox13 As System.Windows.Forms.TextBox
     Friend WithEvents Label42 As System.Windows.Forms.Label
 
-    Private gintMidPosition() As Integer
+    Private gintMidPosition(2) As Integer
     Private gstrModCtg As String        'パターンコード 0:通常
     Private gstrLicense As String
     Private gsngRateP2byP1 As Single
     Private sPos, ePos As MouseEventArgs
 
-    Private Sub FrmMain_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub FrmMain_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         GetPrinterName()
 

@@ -183,6 +183,16 @@ Partial Public Class FrmMain
         ComboBox2.Text = "A4 縦"
 
     End Sub
+
+    ''' <summary>
+    ''' Prints the L-size sheet that Button26 built in PictureBox7 at its real size, 127 x 89 mm,
+    ''' from the page's top-left margin. Nothing is printed while no sheet has been made.
+    ''' </summary>
+    Private Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As PrintPageEventArgs) Handles PrintDocument1.PrintPage
+        If PictureBox7.Image Is Nothing Then Exit Sub
+        ' ページの単位は 1/100 インチ：127mm = 500、89mm = 350.4
+        e.Graphics.DrawImage(PictureBox7.Image, e.MarginBounds.Left, e.MarginBounds.Top, 12700 / 25.4F, 8900 / 25.4F)
+    End Sub
 #End Region
 
     Private Sub Button18_Click(sender As System.Object, e As System.EventArgs) Handles Button18.Click

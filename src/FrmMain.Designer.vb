@@ -520,8 +520,6 @@ Partial Class FrmMain
         '
         'FrmMain
         '
-        Me.AutoScaleDimensions = New System.Drawing.SizeF(7.0!, 15.0!)
-        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(1200, 720)
         Me.Controls.Add(Me.PictureBox1)
         Me.Controls.Add(Me.Button1)

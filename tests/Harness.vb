@@ -14,7 +14,8 @@ Imports System.Threading
 Public Class Harness
     Public ReadOnly Form As FrmMain
     Public ReadOnly Dir As String
-    Public PreviewPages As PreviewPageInfo()
+    ''' <summary>The ink of each page in the last print preview, read before it closed.</summary>
+    Public PreviewInk As Integer()
     Private mstrFileAnswer As String
     Private Shared mstrPhoto As String
 
@@ -78,8 +79,11 @@ Public Class Harness
             End If
         End If
         If Form.PrintPreviewDialog1.Visible Then
-            PreviewPages = Field(Form.PrintPreviewDialog1.PrintPreviewControl, "page_infos")
-            If PreviewPages IsNot Nothing Then Form.PrintPreviewDialog1.Close()
+            Dim pages As PreviewPageInfo() = Field(Form.PrintPreviewDialog1.PrintPreviewControl, "page_infos")
+            If pages IsNot Nothing Then
+                PreviewInk = pages.Select(Function(p) Ink(p.Image)).ToArray()
+                Form.PrintPreviewDialog1.Close()
+            End If
         End If
     End Sub
 

@@ -113,26 +113,16 @@ Public Class CropBoxTests
                 h.Load(Harness.Photo())
                 h.Click(f.Button19)
                 h.Click(f.Button25)
-                ' 拡大 10 %: centre (290, 118), half sizes 78 x 100 become 85.8 x 110
-                h.Click(f.Button5)
-                Assert.Equal({204, 8, 376, 228}, h.Box())
-                Assert.Equal({28, 194}, h.Lines())
-                ' a second 10 % would put the top at -3: refused
-                h.Click(f.Button5)
-                Assert.Equal({204, 8, 376, 228}, h.Box())
-                Assert.Equal({28, 194}, h.Lines())
-                h.AssertCrops()
-                ' 縮小 10 %, 縮小微 3 %, 拡大微 2 %
-                h.Click(f.Button3)
-                Assert.Equal({213, 19, 367, 217}, h.Box())
-                Assert.Equal({37, 186}, h.Lines())
-                h.Click(f.Button4)
-                Assert.Equal({215, 22, 365, 214}, h.Box())
-                Assert.Equal({39, 184}, h.Lines())
-                h.Click(f.Button6)
-                Assert.Equal({214, 20, 366, 216}, h.Box())
-                Assert.Equal({37, 185}, h.Lines())
-                h.AssertCrops()
+                ' 拡大 10 % about the centre (290, 118): half sizes 78 x 100 become 85.8 x 110; a second
+                ' 10 % would put the top at -3 and is refused; then 縮小 10 %, 縮小微 3 %, 拡大微 2 %
+                For Each r In {(f.Button5, {204, 8, 376, 228}, {28, 194}), (f.Button5, {204, 8, 376, 228}, {28, 194}),
+                               (f.Button3, {213, 19, 367, 217}, {37, 186}), (f.Button4, {215, 22, 365, 214}, {39, 184}),
+                               (f.Button6, {214, 20, 366, 216}, {37, 185})}
+                    h.Click(r.Item1)
+                    Assert.Equal(r.Item2, h.Box())
+                    Assert.Equal(r.Item3, h.Lines())
+                    h.AssertCrops()
+                Next
             End Sub)
     End Sub
 

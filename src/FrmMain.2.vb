@@ -428,6 +428,7 @@ Partial Public Class FrmMain
                     Next
                 Next
 
+                objgr.Dispose()
                 .Refresh()
 
             End With
@@ -495,6 +496,7 @@ Partial Public Class FrmMain
                 Next
 
 
+                objgr.Dispose()
                 .Refresh()
 
             End With

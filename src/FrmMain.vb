@@ -161,6 +161,7 @@ Partial Public Class FrmMain
             ' land exactly on the smaller bitmap.
             g.ScaleTransform(sngRate, sngRate)              'mod at 28/03
             g.DrawImage(PictureBox2.Image, 0, 0, PictureBox2.Width, PictureBox2.Height)
+            g.Dispose()
             .Refresh()
             .Visible = True
         End With
@@ -178,6 +179,7 @@ Partial Public Class FrmMain
             End With
             g.ScaleTransform(sngRate, sngRate)              'mod at 28/03
             g.DrawImage(PictureBox2.Image, 0, 0, PictureBox2.Width, PictureBox2.Height)
+            g.Dispose()
             .Refresh()
         End With
 
@@ -208,6 +210,7 @@ Partial Public Class FrmMain
             End With
             g.ScaleTransform(1, 1)                          'mod at 28/03
             g.DrawImage(PictureBox3.Image, 0, 0, PictureBox3.Width, PictureBox3.Height)
+            g.Dispose()
             .Refresh()
         End With
 

@@ -28,18 +28,19 @@ Public Class Harness
         Dim err As Exception = Nothing
         Dim t As New Thread(
             Sub()
-                Dim pstrDir = Path.Combine(Path.GetTempPath(), "facephoto-" & Guid.NewGuid().ToString("N"))
-                Directory.CreateDirectory(pstrDir)
-                Environment.CurrentDirectory = pstrDir
-                Dim f As New FrmMain()
+                Dim f As FrmMain = Nothing
                 Try
+                    Dim pstrDir = Path.Combine(Path.GetTempPath(), "facephoto-" & Guid.NewGuid().ToString("N"))
+                    Directory.CreateDirectory(pstrDir)
+                    Environment.CurrentDirectory = pstrDir
+                    f = New FrmMain()
                     f.Show()
                     Application.DoEvents()
                     body(New Harness(f, pstrDir))
                 Catch ex As Exception
                     err = ex
                 Finally
-                    If Not f.IsDisposed Then f.Dispose()
+                    If f IsNot Nothing AndAlso Not f.IsDisposed Then f.Dispose()
                 End Try
             End Sub)
         t.SetApartmentState(ApartmentState.STA)

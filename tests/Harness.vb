@@ -7,7 +7,7 @@ Imports System.Threading
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
-''' Drives a real FrmMain, shown on an STA thread of its own with a working directory of its own
+''' Drives a real FrmMain, shown on the tests' one STA thread with a working directory of its own
 ''' (saves land there), answers its message boxes, its open-file dialog and its print preview,
 ''' and reads the form's private state.
 ''' </summary>
@@ -24,9 +24,28 @@ Public Class Harness
         Dir = pstrDir
     End Sub
 
+    ''' <summary>
+    ''' The one STA thread that every test's form lives on, as the program has one UI thread; garbage
+    ''' left by a test is finalized on it before the next test starts.
+    ''' </summary>
+    Private Shared ReadOnly mobjJobs As New Concurrent.BlockingCollection(Of Action)
+    Private Shared mthrUi As Thread
+
     Public Shared Sub Run(body As Action(Of Harness))
         Dim err As Exception = Nothing
-        Dim t As New Thread(
+        Dim done As New ManualResetEventSlim()
+        SyncLock mobjJobs
+            If mthrUi Is Nothing Then
+                mthrUi = New Thread(Sub()
+                                        For Each job In mobjJobs.GetConsumingEnumerable()
+                                            job()
+                                        Next
+                                    End Sub) With {.IsBackground = True}
+                mthrUi.SetApartmentState(ApartmentState.STA)
+                mthrUi.Start()
+            End If
+        End SyncLock
+        mobjJobs.Add(
             Sub()
                 Dim f As FrmMain = Nothing
                 Try
@@ -41,11 +60,12 @@ Public Class Harness
                     err = ex
                 Finally
                     If f IsNot Nothing AndAlso Not f.IsDisposed Then f.Dispose()
+                    GC.Collect()
+                    GC.WaitForPendingFinalizers()
+                    done.Set()
                 End Try
             End Sub)
-        t.SetApartmentState(ApartmentState.STA)
-        t.Start()
-        t.Join()
+        done.Wait()
         If err IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(err).Throw()
     End Sub
 

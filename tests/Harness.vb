@@ -29,22 +29,20 @@ Public Class Harness
     ''' left by a test is finalized on it before the next test starts.
     ''' </summary>
     Private Shared ReadOnly mobjJobs As New Concurrent.BlockingCollection(Of Action)
-    Private Shared mthrUi As Thread
+
+    Shared Sub New()
+        Dim t As New Thread(Sub()
+                                For Each job In mobjJobs.GetConsumingEnumerable()
+                                    job()
+                                Next
+                            End Sub) With {.IsBackground = True}
+        t.SetApartmentState(ApartmentState.STA)
+        t.Start()
+    End Sub
 
     Public Shared Sub Run(body As Action(Of Harness))
         Dim err As Exception = Nothing
         Dim done As New ManualResetEventSlim()
-        SyncLock mobjJobs
-            If mthrUi Is Nothing Then
-                mthrUi = New Thread(Sub()
-                                        For Each job In mobjJobs.GetConsumingEnumerable()
-                                            job()
-                                        Next
-                                    End Sub) With {.IsBackground = True}
-                mthrUi.SetApartmentState(ApartmentState.STA)
-                mthrUi.Start()
-            End If
-        End SyncLock
         mobjJobs.Add(
             Sub()
                 Dim f As FrmMain = Nothing

@@ -1,5 +1,3 @@
-Imports System.Drawing.Printing
-
 ''' <summary>Printing the L-size sheet on the CUPS printer "PDF" (cups-pdf) and previewing it.</summary>
 Public Class PrintTests
     Private Shared ReadOnly PdfDir As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")

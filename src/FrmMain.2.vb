@@ -584,11 +584,13 @@ Partial Public Class FrmMain
     ''' settings it holds at that moment.
     ''' </summary>
     Private Sub Button27_Click(sender As System.Object, e As System.EventArgs) Handles Button27.Click
+        Dim objController As PrintController = PrintDocument1.PrintController
         ''PrintPreviewDialogコントロールのDocumentプロパティにPrintDocumentコントロールを設定
         PrintPreviewDialog1.Document = PrintDocument1
 
         ''印刷プレビューダイアログの表示
         PrintPreviewDialog1.ShowDialog()
+        PrintDocument1.PrintController = objController
     End Sub
 
     ''' <summary>

@@ -17,6 +17,7 @@ Public Class PrintTests
                 h.Click(f.Button26)
                 f.ComboBox1.Text = "PDF"
                 f.ComboBox2.Text = "A4 縦"
+                h.Click(f.Button27)
                 Assert.Empty(h.Click(f.Button28))
             End Sub)
 

@@ -109,6 +109,9 @@ Public Class Harness
     ''' <summary>Loads a file through Button1's dialog; Nothing cancels the dialog.</summary>
     Public Sub Load(pstrFile As String)
         mstrFileAnswer = pstrFile
+        ' Mono's dialog opens the folder it remembers and makes thumbnails of its pictures; closed
+        ' before they are done, it deadlocks. An empty folder leaves it none to make.
+        GetType(FileDialog).Assembly.GetType("System.Windows.Forms.MWFConfig").GetMethod("SetValue").Invoke(Nothing, {"FileDialog", "LastFolder", Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "facephoto-open")).FullName})
         Click(Form.Button1)
     End Sub
 

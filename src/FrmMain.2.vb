@@ -31,6 +31,7 @@ Partial Public Class FrmMain
         ' handle.
         Dim lintGcenter() As Integer
         Dim objPen As Pen = New Pen(Color.Magenta, 2)
+        Dim objGr As Graphics = PictureBox1.CreateGraphics
 
         ReDim lintGcenter(4)
         ' Assigning the Double quotient to an Integer rounds half to even: (10 + 21) / 2 = 15.5
@@ -49,79 +50,79 @@ Partial Public Class FrmMain
                 If (pintXpos >= gintPosition(1) - 8 And pintXpos <= gintPosition(1) + 8 And pintYpos >= gintPosition(2) - 8 And pintYpos <= gintPosition(2) + 8) Then
                     ' Marks drawn through CreateGraphics are not kept by the PictureBox; the next
                     ' repaint of PictureBox1 removes them.
-                    PictureBox1.CreateGraphics.DrawRectangle(objPen, gintPosition(1) - 8, gintPosition(2) - 8, 16, 16)
-                    PictureBox1.CreateGraphics.FillRectangle(Brushes.Magenta, gintPosition(1) - 8, gintPosition(2) - 8, 16, 16)
+                    objGr.DrawRectangle(objPen, gintPosition(1) - 8, gintPosition(2) - 8, 16, 16)
+                    objGr.FillRectangle(Brushes.Magenta, gintPosition(1) - 8, gintPosition(2) - 8, 16, 16)
                     gintSquareNo = 1
 
                 Else
-                    PictureBox1.CreateGraphics.DrawRectangle(objPen, gintPosition(1) - 8, gintPosition(2) - 8, 16, 16)
+                    objGr.DrawRectangle(objPen, gintPosition(1) - 8, gintPosition(2) - 8, 16, 16)
                 End If
 
                 If (pintXpos >= gintPosition(3) - 8 And pintXpos <= gintPosition(3) + 8 And pintYpos >= gintPosition(2) - 8 And pintYpos <= gintPosition(2) + 8) Then
-                    PictureBox1.CreateGraphics.DrawRectangle(objPen, gintPosition(3) - 8, gintPosition(2) - 8, 16, 16)
-                    PictureBox1.CreateGraphics.FillRectangle(Brushes.Magenta, gintPosition(3) - 8, gintPosition(2) - 8, 16, 16)
+                    objGr.DrawRectangle(objPen, gintPosition(3) - 8, gintPosition(2) - 8, 16, 16)
+                    objGr.FillRectangle(Brushes.Magenta, gintPosition(3) - 8, gintPosition(2) - 8, 16, 16)
                     gintSquareNo = 2
 
                 Else
-                    PictureBox1.CreateGraphics.DrawRectangle(objPen, gintPosition(3) - 8, gintPosition(2) - 8, 16, 16)
+                    objGr.DrawRectangle(objPen, gintPosition(3) - 8, gintPosition(2) - 8, 16, 16)
                 End If
 
 
                 If (pintXpos >= gintPosition(1) - 8 And pintXpos <= gintPosition(1) + 8 And pintYpos >= gintPosition(4) - 8 And pintYpos <= gintPosition(4) + 8) Then
-                    PictureBox1.CreateGraphics.DrawRectangle(objPen, gintPosition(1) - 8, gintPosition(4) - 8, 16, 16)
-                    PictureBox1.CreateGraphics.FillRectangle(Brushes.Magenta, gintPosition(1) - 8, gintPosition(4) - 8, 16, 16)
+                    objGr.DrawRectangle(objPen, gintPosition(1) - 8, gintPosition(4) - 8, 16, 16)
+                    objGr.FillRectangle(Brushes.Magenta, gintPosition(1) - 8, gintPosition(4) - 8, 16, 16)
                     gintSquareNo = 3
 
                 Else
-                    PictureBox1.CreateGraphics.DrawRectangle(objPen, gintPosition(1) - 8, gintPosition(4) - 8, 16, 16)
+                    objGr.DrawRectangle(objPen, gintPosition(1) - 8, gintPosition(4) - 8, 16, 16)
                 End If
 
 
                 If (pintXpos >= gintPosition(3) - 8 And pintXpos <= gintPosition(3) + 8 And pintYpos >= gintPosition(4) - 8 And pintYpos <= gintPosition(4) + 8) Then
-                    PictureBox1.CreateGraphics.DrawRectangle(objPen, gintPosition(3) - 8, gintPosition(4) - 8, 16, 16)
-                    PictureBox1.CreateGraphics.FillRectangle(Brushes.Magenta, gintPosition(3) - 8, gintPosition(4) - 8, 16, 16)
+                    objGr.DrawRectangle(objPen, gintPosition(3) - 8, gintPosition(4) - 8, 16, 16)
+                    objGr.FillRectangle(Brushes.Magenta, gintPosition(3) - 8, gintPosition(4) - 8, 16, 16)
                     gintSquareNo = 4
 
                 Else
-                    PictureBox1.CreateGraphics.DrawRectangle(objPen, gintPosition(3) - 8, gintPosition(4) - 8, 16, 16)
+                    objGr.DrawRectangle(objPen, gintPosition(3) - 8, gintPosition(4) - 8, 16, 16)
                 End If
 
                 If (pintXpos >= lintGcenter(0) - 8 And pintXpos <= lintGcenter(0) + 8 And pintYpos >= gintPosition(2) - 8 And pintYpos <= gintPosition(2) + 8) Then
-                    PictureBox1.CreateGraphics.DrawRectangle(objPen, lintGcenter(0) - 8, gintPosition(2) - 8, 16, 16)
-                    PictureBox1.CreateGraphics.FillRectangle(Brushes.Magenta, lintGcenter(0) - 8, gintPosition(2) - 8, 16, 16)
+                    objGr.DrawRectangle(objPen, lintGcenter(0) - 8, gintPosition(2) - 8, 16, 16)
+                    objGr.FillRectangle(Brushes.Magenta, lintGcenter(0) - 8, gintPosition(2) - 8, 16, 16)
                     gintSquareNo = 5
 
                 Else
-                    PictureBox1.CreateGraphics.DrawRectangle(objPen, lintGcenter(0) - 8, gintPosition(2) - 8, 16, 16)
+                    objGr.DrawRectangle(objPen, lintGcenter(0) - 8, gintPosition(2) - 8, 16, 16)
                 End If
 
                 If (pintXpos >= gintPosition(1) - 8 And pintXpos <= gintPosition(1) + 8 And pintYpos >= lintGcenter(1) - 8 And pintYpos <= lintGcenter(1) + 8) Then
-                    PictureBox1.CreateGraphics.DrawRectangle(objPen, gintPosition(1) - 8, lintGcenter(1) - 8, 16, 16)
-                    PictureBox1.CreateGraphics.FillRectangle(Brushes.Magenta, gintPosition(1) - 8, lintGcenter(1) - 8, 16, 16)
+                    objGr.DrawRectangle(objPen, gintPosition(1) - 8, lintGcenter(1) - 8, 16, 16)
+                    objGr.FillRectangle(Brushes.Magenta, gintPosition(1) - 8, lintGcenter(1) - 8, 16, 16)
                     gintSquareNo = 6
 
                 Else
-                    PictureBox1.CreateGraphics.DrawRectangle(objPen, gintPosition(1) - 8, lintGcenter(1) - 8, 16, 16)
+                    objGr.DrawRectangle(objPen, gintPosition(1) - 8, lintGcenter(1) - 8, 16, 16)
 
                 End If
 
                 If (pintXpos >= gintPosition(3) - 8 And pintXpos <= gintPosition(3) + 8 And pintYpos >= lintGcenter(1) - 8 And pintYpos <= lintGcenter(1) + 8) Then
-                    PictureBox1.CreateGraphics.DrawRectangle(objPen, gintPosition(3) - 8, lintGcenter(1) - 8, 16, 16)
-                    PictureBox1.CreateGraphics.FillRectangle(Brushes.Magenta, gintPosition(3) - 8, lintGcenter(1) - 8, 16, 16)
+                    objGr.DrawRectangle(objPen, gintPosition(3) - 8, lintGcenter(1) - 8, 16, 16)
+                    objGr.FillRectangle(Brushes.Magenta, gintPosition(3) - 8, lintGcenter(1) - 8, 16, 16)
                     gintSquareNo = 7
 
                 Else
-                    PictureBox1.CreateGraphics.DrawRectangle(objPen, gintPosition(3) - 8, lintGcenter(1) - 8, 16, 16)
+                    objGr.DrawRectangle(objPen, gintPosition(3) - 8, lintGcenter(1) - 8, 16, 16)
 
                 End If
 
                 If (pintXpos >= lintGcenter(0) - 8 And pintXpos <= lintGcenter(0) + 8 And pintYpos >= gintPosition(4) - 8 And pintYpos <= gintPosition(4) + 8) Then
-                    PictureBox1.CreateGraphics.DrawRectangle(objPen, lintGcenter(0) - 8, gintPosition(4) - 8, 16, 16)
-                    PictureBox1.CreateGraphics.FillRectangle(Brushes.Magenta, lintGcenter(0) - 8, gintPosition(4) - 8, 16, 16)
+                    objGr.DrawRectangle(objPen, lintGcenter(0) - 8, gintPosition(4) - 8, 16, 16)
+                    objGr.FillRectangle(Brushes.Magenta, lintGcenter(0) - 8, gintPosition(4) - 8, 16, 16)
                     gintSquareNo = 8
 
                 Else
-                    PictureBox1.CreateGraphics.DrawRectangle(objPen, lintGcenter(0) - 8, gintPosition(4) - 8, 16, 16)
+                    objGr.DrawRectangle(objPen, lintGcenter(0) - 8, gintPosition(4) - 8, 16, 16)
 
                 End If
 
@@ -129,35 +130,37 @@ Partial Public Class FrmMain
                 ' Style "04" adds handles 10 and 11 on the centre column at the heights in
                 ' gintMidPosition(1) and (2); both are 0 right after a style button is pressed.
                 If (pintXpos >= lintGcenter(0) - 8 And pintXpos <= lintGcenter(0) + 8 And pintYpos >= gintMidPosition(1) - 8 And pintYpos <= gintMidPosition(1) + 8) Then
-                    PictureBox1.CreateGraphics.DrawRectangle(objPen, lintGcenter(0) - 8, gintMidPosition(1) - 8, 16, 16)
-                    PictureBox1.CreateGraphics.FillRectangle(Brushes.Magenta, lintGcenter(0) - 8, gintMidPosition(1) - 8, 16, 16)
+                    objGr.DrawRectangle(objPen, lintGcenter(0) - 8, gintMidPosition(1) - 8, 16, 16)
+                    objGr.FillRectangle(Brushes.Magenta, lintGcenter(0) - 8, gintMidPosition(1) - 8, 16, 16)
                     gintSquareNo = 10
 
                 Else
-                    PictureBox1.CreateGraphics.DrawRectangle(objPen, lintGcenter(0) - 8, gintMidPosition(1) - 8, 16, 16)
+                    objGr.DrawRectangle(objPen, lintGcenter(0) - 8, gintMidPosition(1) - 8, 16, 16)
 
                 End If
 
                 If (pintXpos >= lintGcenter(0) - 8 And pintXpos <= lintGcenter(0) + 8 And pintYpos >= gintMidPosition(2) - 8 And pintYpos <= gintMidPosition(2) + 8) Then
-                    PictureBox1.CreateGraphics.DrawRectangle(objPen, lintGcenter(0) - 8, gintMidPosition(2) - 8, 16, 16)
-                    PictureBox1.CreateGraphics.FillRectangle(Brushes.Magenta, lintGcenter(0) - 8, gintMidPosition(2) - 8, 16, 16)
+                    objGr.DrawRectangle(objPen, lintGcenter(0) - 8, gintMidPosition(2) - 8, 16, 16)
+                    objGr.FillRectangle(Brushes.Magenta, lintGcenter(0) - 8, gintMidPosition(2) - 8, 16, 16)
                     gintSquareNo = 11
 
                 Else
-                    PictureBox1.CreateGraphics.DrawRectangle(objPen, lintGcenter(0) - 8, gintMidPosition(2) - 8, 16, 16)
+                    objGr.DrawRectangle(objPen, lintGcenter(0) - 8, gintMidPosition(2) - 8, 16, 16)
 
                 End If
         End Select
         ' The centre handle is tested for every style, including values outside the cases above.
         If (pintXpos >= lintGcenter(0) - 8 And pintXpos <= lintGcenter(0) + 8 And pintYpos >= lintGcenter(1) - 8 And pintYpos <= lintGcenter(1) + 8) Then
-            PictureBox1.CreateGraphics.DrawRectangle(objPen, lintGcenter(0) - 8, lintGcenter(1) - 8, 16, 16)
-            PictureBox1.CreateGraphics.FillRectangle(Brushes.Magenta, lintGcenter(0) - 8, lintGcenter(1) - 8, 16, 16)
+            objGr.DrawRectangle(objPen, lintGcenter(0) - 8, lintGcenter(1) - 8, 16, 16)
+            objGr.FillRectangle(Brushes.Magenta, lintGcenter(0) - 8, lintGcenter(1) - 8, 16, 16)
             gintSquareNo = 9
 
         Else
-            PictureBox1.CreateGraphics.DrawRectangle(objPen, lintGcenter(0) - 8, lintGcenter(1) - 8, 16, 16)
+            objGr.DrawRectangle(objPen, lintGcenter(0) - 8, lintGcenter(1) - 8, 16, 16)
 
         End If
+        objGr.Dispose()
+        objPen.Dispose()
 
     End Sub
 

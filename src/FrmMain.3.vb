@@ -105,6 +105,13 @@ Partial Public Class FrmMain
             End If
         End With
 
+        ' In mode "04" the crown margin and face length must also be at least 3; checked before the
+        ' box and lines change, so a refused press leaves them as shown.
+        If gstrModCtg = "04" And (pintSou(3) <= 2 Or pintSou(4) <= 2) Then
+            MsgBox("写真上部と頭頂部の余白　頭頂部からあごまで　を正確に入力して下さい。")
+            Exit Sub
+        End If
+
         ''-- 比率（横÷縦）
         psngRatio = pintSou(1) / pintSou(2)
 
@@ -126,11 +133,6 @@ Partial Public Class FrmMain
             Case "03"
 
             Case "04"
-                ' In mode "04" the crown margin and face length must also be at least 3.
-                If pintSou(3) <= 2 Or pintSou(4) <= 2 Then
-                    MsgBox("写真上部と頭頂部の余白　頭頂部からあごまで　を正確に入力して下さい。")
-                    Exit Sub
-                End If
                 gintMidPosition(1) = gintPosition(2) + ((200 * pintSou(3)) / pintSou(2))
                 gintMidPosition(2) = gintPosition(2) + ((200 * (pintSou(3) + pintSou(4))) / pintSou(2))
         End Select
@@ -246,15 +248,15 @@ Partial Public Class FrmMain
         Dim mBrush As Brush
         Dim pstrText(10) As String
 
-        pencil1 = New Pen(Color.Black, 0.2)
-        pencil3 = New Pen(Color.Magenta, 2)
-        mfont = New Font("ＭＳ ゴシック", 12)
-        mBrush = Brushes.Black
         ' If either line lies within 5 px of the top or bottom edge, or is 0 as outside mode "04",
         ' nothing is drawn.
         If pintY0 <= 5 Or pintY1 >= PictureBox1.Height - 5 Then
             Exit Sub
         End If
+        pencil1 = New Pen(Color.Black, 0.2)
+        pencil3 = New Pen(Color.Magenta, 2)
+        mfont = New Font("ＭＳ ゴシック", 12)
+        mBrush = Brushes.Black
 
         ' Horizontal centre of the box, where the square handles sit.
         pintLine2(0) = (gintPosition(1) + gintPosition(3)) / 2
@@ -266,20 +268,25 @@ Partial Public Class FrmMain
             Case "03"
 
             Case "04"
+                Dim objGr As Graphics = PictureBox1.CreateGraphics
                 ''--  枠の作成
-                PictureBox1.CreateGraphics.DrawLine(pencil3, gintPosition(1), pintY0, gintPosition(3), pintY0)
-                PictureBox1.CreateGraphics.DrawLine(pencil3, gintPosition(1), pintY1, gintPosition(3), pintY1)
+                objGr.DrawLine(pencil3, gintPosition(1), pintY0, gintPosition(3), pintY0)
+                objGr.DrawLine(pencil3, gintPosition(1), pintY1, gintPosition(3), pintY1)
 
                 ''--  枠の拡大作成
-                PictureBox1.CreateGraphics.DrawRectangle(pencil3, pintLine2(0) - 8, pintY0 - 8, 16, 16)
-                PictureBox1.CreateGraphics.DrawRectangle(pencil3, pintLine2(0) - 8, pintY1 - 8, 16, 16)
+                objGr.DrawRectangle(pencil3, pintLine2(0) - 8, pintY0 - 8, 16, 16)
+                objGr.DrawRectangle(pencil3, pintLine2(0) - 8, pintY1 - 8, 16, 16)
 
                 ''--  補助テキストの作成
-                PictureBox1.CreateGraphics.FillRectangle(Brushes.White, gintPosition(3) + 2, pintY0 - 7, 5 * 12, 10 + 10)
-                PictureBox1.CreateGraphics.FillRectangle(Brushes.White, gintPosition(3) + 2, pintY1 - 7, 5 * 12, 10 + 10)
-                PictureBox1.CreateGraphics.DrawString("頭頂部", mfont, Brushes.Black, gintPosition(3) + 5, pintY0 - 5)
-                PictureBox1.CreateGraphics.DrawString("あご", mfont, Brushes.Black, gintPosition(3) + 5, pintY1 - 5)
+                objGr.FillRectangle(Brushes.White, gintPosition(3) + 2, pintY0 - 7, 5 * 12, 10 + 10)
+                objGr.FillRectangle(Brushes.White, gintPosition(3) + 2, pintY1 - 7, 5 * 12, 10 + 10)
+                objGr.DrawString("頭頂部", mfont, Brushes.Black, gintPosition(3) + 5, pintY0 - 5)
+                objGr.DrawString("あご", mfont, Brushes.Black, gintPosition(3) + 5, pintY1 - 5)
+                objGr.Dispose()
         End Select
+        pencil1.Dispose()
+        pencil3.Dispose()
+        mfont.Dispose()
     End Sub
     Private Sub PictureBox1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox1.Click
 

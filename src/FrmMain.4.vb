@@ -656,6 +656,7 @@ Partial Public Class FrmMain
 
 
         With PictureBox4
+            If .Image IsNot Nothing Then .Image.Dispose()
             .Image = New Bitmap(gintPosition(3) - gintPosition(1), gintPosition(4) - gintPosition(2))
             .SizeMode = PictureBoxSizeMode.AutoSize
             g4 = Graphics.FromImage(.Image)
@@ -679,6 +680,7 @@ Partial Public Class FrmMain
         intWidth = (gintPosition(3) - gintPosition(1)) * gsngRateP2byP1
         intHeight = (gintPosition(4) - gintPosition(2)) * gsngRateP2byP1
         With PictureBox9
+            If .Image IsNot Nothing Then .Image.Dispose()
             .Image = New Bitmap(intWidth, intHeight)
             .SizeMode = PictureBoxSizeMode.AutoSize
             g9 = Graphics.FromImage(.Image)

@@ -116,7 +116,9 @@ Partial Public Class FrmMain
         ' AutoSize must be set before the image is assigned, so the box takes the image size that
         ' DispPic2toPic1 reads.
         PictureBox2.SizeMode = PictureBoxSizeMode.AutoSize
+        Dim objOld As Image = PictureBox2.Image
         PictureBox2.Image = Image.FromFile(sFileName)
+        If objOld IsNot Nothing Then objOld.Dispose()
 
         DispPic2toPic1()
 
@@ -151,6 +153,7 @@ Partial Public Class FrmMain
             .Visible = False
             .SizeMode = PictureBoxSizeMode.StretchImage
             .Size = New Size(CInt(lngWidthP2 * sngRate), CInt(lngHeightP2 * sngRate))
+            If .Image IsNot Nothing Then .Image.Dispose()
             .Image = New Bitmap(.Width, .Height)            ' Bitmapオブジェクトを作成
             g = Graphics.FromImage(.Image)                  ' Graphicsオブジェクトを作成
             With g
@@ -171,6 +174,7 @@ Partial Public Class FrmMain
         With PictureBox3
             .SizeMode = PictureBoxSizeMode.StretchImage
             .Size = New Size(CInt(lngWidthP2 * sngRate), CInt(lngHeightP2 * sngRate))
+            If .Image IsNot Nothing Then .Image.Dispose()
             .Image = New Bitmap(.Width, .Height)            ' Bitmapオブジェクトを作成
             g = Graphics.FromImage(.Image)                  ' Graphicsオブジェクトを作成
             With g
@@ -233,7 +237,9 @@ Partial Public Class FrmMain
 
             Case ".jpg", ".JPG", ".bmp", ".BMP", ".png", ".PNG"
                 PictureBox2.SizeMode = PictureBoxSizeMode.AutoSize
+                Dim objOld As Image = PictureBox2.Image
                 PictureBox2.Image = Image.FromFile(astr(0))
+                If objOld IsNot Nothing Then objOld.Dispose()
                 DispPic2toPic1()
         End Select
 

@@ -41,6 +41,8 @@ Partial Public Class FrmMain
             Next
         Next
         g.Dispose()
+        pencil1.Dispose()
+        pencil3.Dispose()
     End Sub
 #End Region
 

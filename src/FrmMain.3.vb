@@ -1,5 +1,3 @@
-Imports System.Io
-Imports System.Drawing.Drawing2D
 Imports System.Drawing.Imaging
 Partial Public Class FrmMain
     Inherits System.Windows.Forms.Form

@@ -1,8 +1,3 @@
-Imports System.Drawing
-Imports System.Drawing.Imaging
-Imports System.Runtime.InteropServices
-Imports System.Media
-
 Partial Public Class FrmMain
     Inherits System.Windows.Forms.Form
 

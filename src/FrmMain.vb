@@ -197,7 +197,7 @@ Partial Public Class FrmMain
         Dim g As Graphics
 
         With PictureBox1
-            ' 1) 古い Bitmap オブジェクトがあれば解放します。
+            ' 古い Bitmap オブジェクトがあれば解放します。
             If .Image IsNot Nothing Then
                 .Image.Dispose()
                 .Image = Nothing

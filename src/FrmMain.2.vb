@@ -376,8 +376,8 @@ Partial Public Class FrmMain
         With PictureBox7
             ' The Bitmap below is built from this control's size, so these values fix the saved
             ' JPEG at 1500 x 1051. The previous sheet is disposed before a new one replaces it.
-            .Width = 1500 / 1
-            .Height = 1051 / 1
+            .Width = 1500
+            .Height = 1051
             If .Image IsNot Nothing Then
                 .Image.Dispose()
                 .Image = Nothing
@@ -415,11 +415,9 @@ Partial Public Class FrmMain
                     .ResetTransform()
                 End With
 
-                Dim ltmp As Single
-                ltmp = 1
                 ' After ResetTransform a scale of 1 keeps drawing coordinates equal to bitmap
                 ' pixels.
-                objgr.ScaleTransform(ltmp, ltmp)
+                objgr.ScaleTransform(1, 1)
 
                 For linj = 1 To pintImgCntX
                     For lintk = 1 To pintImgCntY
@@ -487,9 +485,7 @@ Partial Public Class FrmMain
                     .ResetTransform()
                 End With
 
-                Dim ltmp As Single
-                ltmp = 1
-                objgr.ScaleTransform(ltmp, ltmp)
+                objgr.ScaleTransform(1, 1)
 
 
                 For linj = 1 To pintImgCntX
@@ -530,7 +526,6 @@ Partial Public Class FrmMain
     Private Sub Button28_Click(sender As System.Object, e As System.EventArgs) Handles Button28.Click
         Dim udtPS As PaperSize
         Dim enumKind As PaperKind
-        Dim bolPaperSize As Boolean
         Dim lstrStr(10) As String
 
         lstrStr(1) = ComboBox1.Text & ""
@@ -566,13 +561,11 @@ Partial Public Class FrmMain
                 PrintDocument1.DefaultPageSettings.Landscape = True
         End Select
 
-        bolPaperSize = False
         ' Every paper size of the chosen kind is applied in turn, so the last match is kept; if
         ' none matches, the current paper stays and printing still goes ahead.
         For Each udtPS In PrintDocument1.PrinterSettings.PaperSizes
             If udtPS.Kind = enumKind Then
                 PrintDocument1.DefaultPageSettings.PaperSize = udtPS
-                bolPaperSize = True
             End If
         Next
 

@@ -83,7 +83,7 @@ Partial Public Class FrmMain
     ''' </summary>
     Private Sub Button25_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button25.Click
         ''--  顔サイズの設定
-        Dim pintRef(4), pintSou(4) As Integer
+        Dim pintSou(4) As Integer
         Dim psngRatio As Single
         ''-   プロポーショナルで指定
         pintSou(1) = Val(TextBox1.Text & "")    ''横幅
@@ -146,7 +146,6 @@ Partial Public Class FrmMain
     ''' </summary>
     Private Sub Button21_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button21.Click
         ''--  顔サイズ基本
-        Dim pintRef(4) As Integer
         Dim psngSou(4), psngRatio As Single
         ''-   プロポーショナルで指定
         psngSou(1) = Val(TextBox5.Text & "")    ''長さ
@@ -188,7 +187,7 @@ Partial Public Class FrmMain
     ''' </summary>
     Private Sub Button23_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button23.Click
         ''--  座りモード
-        Dim pintRef(4), pintSizePicture(4) As Integer
+        Dim pintSizePicture(4) As Integer
         Dim psngSou(4), psngRatio As Single
         ''-   プロポーショナルで指定
         psngSou(1) = Val(TextBox7.Text & "")    ''長さ
@@ -239,22 +238,17 @@ Partial Public Class FrmMain
     ''' </summary>
     Public Sub DrawIniLine(ByVal pintY0 As Integer, ByVal pintY1 As Integer)
         ''--  Picture1にガイドライン作成
-        Dim pencil1 As Pen
         Dim pencil3 As Pen
         Dim pintLine2(4) As Integer
         Dim mfont As Font
-        Dim mBrush As Brush
-        Dim pstrText(10) As String
 
         ' If either line lies within 5 px of the top or bottom edge, or is 0 as outside mode "04",
         ' nothing is drawn.
         If pintY0 <= 5 Or pintY1 >= PictureBox1.Height - 5 Then
             Exit Sub
         End If
-        pencil1 = New Pen(Color.Black, 0.2)
         pencil3 = New Pen(Color.Magenta, 2)
         mfont = New Font("ＭＳ ゴシック", 12)
-        mBrush = Brushes.Black
 
         ' Horizontal centre of the box, where the square handles sit.
         pintLine2(0) = (gintPosition(1) + gintPosition(3)) / 2
@@ -282,7 +276,6 @@ Partial Public Class FrmMain
                 objGr.DrawString("あご", mfont, Brushes.Black, gintPosition(3) + 5, pintY1 - 5)
                 objGr.Dispose()
         End Select
-        pencil1.Dispose()
         pencil3.Dispose()
         mfont.Dispose()
     End Sub
@@ -295,8 +288,7 @@ Partial Public Class FrmMain
     Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button7.Click
         ''--  小矢印　四角短縮
         Dim pintPictureW, pintPictureH As Integer
-        Dim pintBefore(6), pintW1(4), pintW2(4) As Integer
-        Dim pstrText(10) As String
+        Dim pintBefore(6) As Integer
         Dim pstrResult As String
 
         ''-- 写真の大きさ取得
@@ -383,8 +375,7 @@ Partial Public Class FrmMain
     Private Sub Button9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button9.Click
         ''--  小矢印　四角短縮微調整
         Dim pintPictureW, pintPictureH As Integer
-        Dim pintBefore(6), pintW1(4), pintW2(4) As Integer
-        Dim pstrText(10) As String
+        Dim pintBefore(6) As Integer
         Dim pstrResult As String
 
         ''-- 写真の大きさ取得
@@ -468,8 +459,7 @@ Partial Public Class FrmMain
     Private Sub Button12_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button12.Click
         ''--  小矢印　四角拡張
         Dim pintPictureW, pintPictureH As Integer
-        Dim pintBefore(6), pintW1(4), pintW2(4) As Integer
-        Dim pstrText(10) As String
+        Dim pintBefore(6) As Integer
         Dim pstrResult As String
 
         ''-- 写真の大きさ取得
@@ -553,8 +543,7 @@ Partial Public Class FrmMain
     Private Sub Button13_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button13.Click
         ''--  小矢印　四角拡張微調整
         Dim pintPictureW, pintPictureH As Integer
-        Dim pintBefore(6), pintW1(4), pintW2(4) As Integer
-        Dim pstrText(10) As String
+        Dim pintBefore(6) As Integer
         Dim pstrResult As String
 
         ''-- 写真の大きさ取得
@@ -638,8 +627,7 @@ Partial Public Class FrmMain
     Private Sub Button14_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button14.Click
         ''--  小矢印　横に狭く
         Dim pintPictureW, pintPictureH As Integer
-        Dim pintBefore(6), pintW1(4), pintW2(4) As Integer
-        Dim pstrText(10) As String
+        Dim pintBefore(6) As Integer
         Dim pstrResult As String
 
         ''-- 写真の大きさ取得
@@ -714,8 +702,7 @@ Partial Public Class FrmMain
     Private Sub Button15_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button15.Click
         ''--  小矢印　横に狭く2
         Dim pintPictureW, pintPictureH As Integer
-        Dim pintBefore(6), pintW1(4), pintW2(4) As Integer
-        Dim pstrText(10) As String
+        Dim pintBefore(6) As Integer
         Dim pstrResult As String
 
         ''-- 写真の大きさ取得

@@ -15,10 +15,7 @@ Partial Public Class FrmMain
     ''' Moves the box 10 px to the right; height and the two mid values stay as they are.
     ''' </summary>
     Private Sub Button16_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button16.Click
-        Dim strMsg(0 To 10) As String
         Dim intPositionBak(0 To 6) As Integer
-        Dim intCutPosInMoto(0 To 4) As Integer
-        Dim intCutPosInSaki(0 To 4) As Integer
         Dim strChk As String
         Dim intWidth As Integer
         Dim intHeight As Integer
@@ -93,10 +90,7 @@ Partial Public Class FrmMain
     ''' Same as Button16 but with a 2 px step, for fine adjustment.
     ''' </summary>
     Private Sub Button17_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button17.Click
-        Dim strMsg(0 To 10) As String
         Dim intPositionBak(0 To 6) As Integer
-        Dim intCutPosInMoto(0 To 4) As Integer
-        Dim intCutPosInSaki(0 To 4) As Integer
         Dim strChk As String
         Dim intWidth As Integer
         Dim intHeight As Integer
@@ -170,10 +164,7 @@ Partial Public Class FrmMain
     ''' Double and are rounded when stored.
     ''' </summary>
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
-        Dim strMsg(0 To 10) As String
         Dim intPositionBak(0 To 6) As Integer
-        Dim intCutPosInMoto(0 To 4) As Integer
-        Dim intCutPosInSaki(0 To 4) As Integer
         Dim strChk As String
         Dim intWidth As Integer
         Dim intHeight As Integer
@@ -269,10 +260,7 @@ Partial Public Class FrmMain
     ''' Shrinks by 3% per click; see Button3 for the formula.
     ''' </summary>
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
-        Dim strMsg(0 To 10) As String
         Dim intPositionBak(0 To 6) As Integer
-        Dim intCutPosInMoto(0 To 4) As Integer
-        Dim intCutPosInSaki(0 To 4) As Integer
         Dim strChk As String
         Dim intWidth As Integer
         Dim intHeight As Integer
@@ -364,10 +352,7 @@ Partial Public Class FrmMain
     ''' check.
     ''' </summary>
     Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button5.Click
-        Dim strMsg(0 To 10) As String
         Dim intPositionBak(0 To 6) As Integer
-        Dim intCutPosInMoto(0 To 4) As Integer
-        Dim intCutPosInSaki(0 To 4) As Integer
         Dim strChk As String
         Dim intWidth As Integer
         Dim intHeight As Integer
@@ -458,10 +443,7 @@ Partial Public Class FrmMain
     ''' Enlarges by 2% per click.
     ''' </summary>
     Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button6.Click
-        Dim strMsg(0 To 10) As String
         Dim intPositionBak(0 To 6) As Integer
-        Dim intCutPosInMoto(0 To 4) As Integer
-        Dim intCutPosInSaki(0 To 4) As Integer
         Dim strChk As String
         Dim intWidth As Integer
         Dim intHeight As Integer
@@ -700,7 +682,6 @@ Partial Public Class FrmMain
     ''' 並べて印刷クリック
     ''' </summary>
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
-        Dim intPositionBak(0 To 4) As Integer
         Dim sngSize(0 To 4) As Single
         Dim sngRatio As Single '"**縮小率
         sngSize(1) = 1

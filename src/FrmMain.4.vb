@@ -622,7 +622,7 @@ Partial Public Class FrmMain
         Dim bmp4, bmp9 As Bitmap
         Dim g4, g9 As Graphics
         Dim intWidth, intHeight As Integer
-        Dim srcRect, srcRect_sengen As Rectangle
+        Dim srcRect, srcRectP2 As Rectangle
 
         '"**P1(Image)から画像を読み込む
         '読み込みは元写真から行う
@@ -651,7 +651,7 @@ Partial Public Class FrmMain
         g4.Dispose()
 
         '発行用は該当サイズの画像を読み込んで拡大する
-        srcRect_sengen = New Rectangle(gintPosition(1) * gsngRateP2byP1, gintPosition(2) * gsngRateP2byP1, (gintPosition(3) - gintPosition(1)) * gsngRateP2byP1, (gintPosition(4) - gintPosition(2)) * gsngRateP2byP1)
+        srcRectP2 = New Rectangle(gintPosition(1) * gsngRateP2byP1, gintPosition(2) * gsngRateP2byP1, (gintPosition(3) - gintPosition(1)) * gsngRateP2byP1, (gintPosition(4) - gintPosition(2)) * gsngRateP2byP1)
         '発行用クロップ画像をセットする
         If gintPosition(3) - gintPosition(1) < 2 Or gintPosition(4) - gintPosition(2) < 2 Then
             Exit Sub
@@ -667,7 +667,7 @@ Partial Public Class FrmMain
             .SizeMode = PictureBoxSizeMode.AutoSize
             g9 = Graphics.FromImage(.Image)
         End With
-        g9.DrawImage(bmp9, 0, 0, srcRect_sengen, GraphicsUnit.Pixel)
+        g9.DrawImage(bmp9, 0, 0, srcRectP2, GraphicsUnit.Pixel)
         '後片付け
         bmp9.Dispose()
         g9.Dispose()
@@ -750,36 +750,36 @@ Partial Public Class FrmMain
             'Set format of rectangle drawn around the string.
             Dim pen As New Pen(Color.Red, 4)
             Dim X, Y, W, H As Integer
-            Dim g4 As Graphics
+            Dim g9 As Graphics
 
             With PictureBox9
                 ' The red frame covers the middle 40% of the control. With AutoSize this is the
                 ' output image size.
-                X = CInt(.Size.Width * 0.3)
-                Y = CInt(.Size.Height * 0.3)
-                W = CInt(.Size.Width * 0.4)
-                H = CInt(.Size.Height * 0.4)
+                X = .Size.Width * 0.3
+                Y = .Size.Height * 0.3
+                W = .Size.Width * 0.4
+                H = .Size.Height * 0.4
 
-                g4 = Graphics.FromImage(.Image)
+                g9 = Graphics.FromImage(.Image)
 
                 .Font = New Font("ＭＳ Ｐゴシック", 36)
 
-                g4.DrawString("●◆●▼", .Font, Brushes.Red, CSng(.Size.Width * 0.5), 50, stringFormat)
+                g9.DrawString("●◆●▼", .Font, Brushes.Red, .Size.Width * 0.5, 50, stringFormat)
 
                 ' Three copies of the same text, offset by 80 px along a diagonal in white, black
                 ' and red.
-                g4.DrawString("評価用です。", .Font, Brushes.White, CSng(.Size.Width * 0.5 - 80), CSng(.Size.Height * 0.5 - 80), stringFormat)
+                g9.DrawString("評価用です。", .Font, Brushes.White, .Size.Width * 0.5 - 80, .Size.Height * 0.5 - 80, stringFormat)
 
-                g4.DrawString("評価用です。", .Font, Brushes.Black, CSng(.Size.Width * 0.5), CSng(.Size.Height * 0.5), stringFormat)
+                g9.DrawString("評価用です。", .Font, Brushes.Black, .Size.Width * 0.5, .Size.Height * 0.5, stringFormat)
 
-                g4.DrawString("評価用です。", .Font, Brushes.Red, CSng(.Size.Width * 0.5 + 80), CSng(.Size.Height * 0.5 + 80), stringFormat)
+                g9.DrawString("評価用です。", .Font, Brushes.Red, .Size.Width * 0.5 + 80, .Size.Height * 0.5 + 80, stringFormat)
 
-                g4.DrawRectangle(pen, X, Y, W, H)
+                g9.DrawRectangle(pen, X, Y, W, H)
                 .Image = .Image
 
             End With
             stringFormat.Dispose()
-            g4.Dispose()
+            g9.Dispose()
 
             '"*********お試しライセンスの場合、写真に印字
         End If

@@ -292,16 +292,16 @@ Partial Public Class FrmMain
                 ' The marks are drawn into PictureBox9's own image, so they stay in it for every
                 ' later save, and each press draws them again on top.
                 Dim sf As New StringFormat(StringFormatFlags.DirectionVertical)
-                Dim hp As New Pen(Color.Red, 4)
+                Dim mPen As New Pen(Color.Red, 4)
 
-                Dim a, b, c, d As Integer
+                Dim pintX, pintY, pintW, pintH As Integer
 
                 ' The red frame spans 30% to 70% of PictureBox9's control size, not its image
                 ' size: a 300 x 400 box gives a frame at (90, 120) sized 120 x 160.
-                a = PictureBox9.Size.Width * 0.3
-                b = PictureBox9.Size.Height * 0.3
-                c = PictureBox9.Size.Width * 0.4
-                d = PictureBox9.Size.Height * 0.4
+                pintX = PictureBox9.Size.Width * 0.3
+                pintY = PictureBox9.Size.Height * 0.3
+                pintW = PictureBox9.Size.Width * 0.4
+                pintH = PictureBox9.Size.Height * 0.4
 
 
                 'Bitmapが表示されているPictureBoxから
@@ -328,7 +328,7 @@ Partial Public Class FrmMain
                 g.DrawString("評価用です。", PictureBox9.Font, Brushes.Red, (PictureBox9.Size.Width * 0.5) + intDist, (PictureBox9.Size.Height * 0.5) + intDist, sf)
 
 
-                g.DrawRectangle(hp, a, b, c, d)
+                g.DrawRectangle(mPen, pintX, pintY, pintW, pintH)
 
                 .Image = .Image
 
@@ -359,12 +359,12 @@ Partial Public Class FrmMain
         Dim objgr As Graphics
         Dim pintImgCntX As Integer
         Dim pintImgCntY As Integer
-        Dim linj As Integer
+        Dim lintj As Integer
         Dim lintk As Integer
-        Dim lintw As Integer
-        Dim lINTh As Integer
-        Dim lSglImgW As Integer
-        Dim lSglImgH As Integer
+        Dim lintW As Integer
+        Dim lintH As Integer
+        Dim lintImgW As Integer
+        Dim lintImgH As Integer
 
 
         '-----------------------------------------------------
@@ -385,20 +385,20 @@ Partial Public Class FrmMain
         End With
 
         '一回の横と縦の個数
-        lintw = Val(TextBox1.Text & "")
-        lINTh = Val(TextBox2.Text & "")
+        lintW = Val(TextBox1.Text & "")
+        lintH = Val(TextBox2.Text & "")
         ' Columns and rows per sheet take TextBox1 and TextBox2 plus 3 each and round down: width
         ' 30 gives Int(121 / 33) = 3 columns, height 40 gives Int(86 / 43) = 2 rows. An empty or
         ' non-numeric box reads as 0 and yields 40 columns or 28 rows of zero-size copies; a value
         ' of -3 divides by zero and the conversion to Integer throws.
-        pintImgCntX = Int(121 / (lintw + 3))
-        pintImgCntY = Int(86 / (lINTh + 3))
+        pintImgCntX = Int(121 / (lintW + 3))
+        pintImgCntY = Int(86 / (lintH + 3))
 
         ' 11.811024 equals 1500 / 127 and 11.808989 equals 1051 / 89, matching this sheet's 1500 x
         ' 1051 bitmap. The product is rounded into an Integer: 30 x 11.811024 = 354.33 becomes 354
         ' pixels.
-        lSglImgW = 11.811024F * lintw
-        lSglImgH = 11.808989F * lINTh
+        lintImgW = 11.811024F * lintW
+        lintImgH = 11.808989F * lintH
 
 
         ' Nothing is drawn or saved for this sheet unless at least one column and one row fit.
@@ -419,13 +419,13 @@ Partial Public Class FrmMain
                 ' pixels.
                 objgr.ScaleTransform(1, 1)
 
-                For linj = 1 To pintImgCntX
+                For lintj = 1 To pintImgCntX
                     For lintk = 1 To pintImgCntY
                         ' Copy (j, k) starts at x = 72 + (j - 1) x (24 + width) and y = 36 + (k -
                         ' 1) x (24 + height). With 354 x 472 copies the columns start at 72, 450
                         ' and 828 and end at 1182; the rows start at 36 and 532 and end at 1004,
                         ' all inside 1500 x 1051.
-                        objgr.DrawImage(PictureBox9.Image, 12 * 6 + (linj - 1) * ((12 * 2) + lSglImgW), 12 * 3 + (lintk - 1) * ((12 * 2) + lSglImgH), lSglImgW, lSglImgH)
+                        objgr.DrawImage(PictureBox9.Image, 12 * 6 + (lintj - 1) * ((12 * 2) + lintImgW), 12 * 3 + (lintk - 1) * ((12 * 2) + lintImgH), lintImgW, lintImgH)
                     Next
                 Next
 
@@ -462,16 +462,16 @@ Partial Public Class FrmMain
 
 
         ''一回の横と縦の個数
-        lintw = Val(TextBox1.Text & "")
-        lINTh = Val(TextBox2.Text & "")
+        lintW = Val(TextBox1.Text & "")
+        lintH = Val(TextBox2.Text & "")
         ' This sheet allows 113 across instead of 121, so width 35 gives Int(113 / 38) = 2 columns
         ' where the L-size sheet gets 3.
-        pintImgCntX = Int(113 / (lintw + 3))
-        pintImgCntY = Int(86 / (lINTh + 3))
+        pintImgCntX = Int(113 / (lintW + 3))
+        pintImgCntY = Int(86 / (lintH + 3))
 
         ' 11.798319 x 119 = 1404, the width of this sheet's bitmap.
-        lSglImgW = 11.798319F * lintw
-        lSglImgH = 11.808989F * lINTh
+        lintImgW = 11.798319F * lintW
+        lintImgH = 11.808989F * lintH
 
 
         If pintImgCntX >= 1 And pintImgCntY >= 1 Then
@@ -488,9 +488,9 @@ Partial Public Class FrmMain
                 objgr.ScaleTransform(1, 1)
 
 
-                For linj = 1 To pintImgCntX
+                For lintj = 1 To pintImgCntX
                     For lintk = 1 To pintImgCntY
-                        objgr.DrawImage(PictureBox9.Image, 12 * 6 + (linj - 1) * ((12 * 2) + lSglImgW), 12 * 3 + (lintk - 1) * ((12 * 2) + lSglImgH), lSglImgW, lSglImgH)
+                        objgr.DrawImage(PictureBox9.Image, 12 * 6 + (lintj - 1) * ((12 * 2) + lintImgW), 12 * 3 + (lintk - 1) * ((12 * 2) + lintImgH), lintImgW, lintImgH)
                     Next
                 Next
 
@@ -610,14 +610,14 @@ Partial Public Class FrmMain
             'ライセンスキーが一致しない場合
             If gstrLicense = "00" Then
                 Dim sf As New StringFormat(StringFormatFlags.DirectionVertical)
-                Dim hp As New Pen(Color.Red, 4)
+                Dim mPen As New Pen(Color.Red, 4)
 
-                Dim a, b, c, d As Integer
+                Dim pintX, pintY, pintW, pintH As Integer
 
-                a = PictureBox9.Size.Width * 0.3
-                b = PictureBox9.Size.Height * 0.3
-                c = PictureBox9.Size.Width * 0.4
-                d = PictureBox9.Size.Height * 0.4
+                pintX = PictureBox9.Size.Width * 0.3
+                pintY = PictureBox9.Size.Height * 0.3
+                pintW = PictureBox9.Size.Width * 0.4
+                pintH = PictureBox9.Size.Height * 0.4
 
 
                 'Bitmapが表示されているPictureBoxから
@@ -642,7 +642,7 @@ Partial Public Class FrmMain
                 g.DrawString("評価用です。", PictureBox9.Font, Brushes.Red, (PictureBox9.Size.Width * 0.5) + intDist, (PictureBox9.Size.Height * 0.5) + intDist, sf)
 
 
-                g.DrawRectangle(hp, a, b, c, d)
+                g.DrawRectangle(mPen, pintX, pintY, pintW, pintH)
 
                 .Image = .Image
 

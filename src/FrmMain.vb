@@ -224,16 +224,16 @@ Partial Public Class FrmMain
         ' イメージ選択
 
         ' イメージファイルを読み込む 25/01
-        Dim filename As String
+        Dim strExt As String
         Dim astr As String()
 
         ' Only the first dropped file is used.
         astr = CType(e.Data.GetData(DataFormats.FileDrop), String())
         ' The last four characters are taken as the extension. Names ending in ".jpeg", or with
         ' mixed case such as ".Jpg", match no case and are ignored without a message.
-        filename = astr(0).Substring(astr(0).Length - 4)
+        strExt = astr(0).Substring(astr(0).Length - 4)
 
-        Select Case filename
+        Select Case strExt
 
             Case ".jpg", ".JPG", ".bmp", ".BMP", ".png", ".PNG"
                 PictureBox2.SizeMode = PictureBoxSizeMode.AutoSize
